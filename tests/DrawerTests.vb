@@ -1,9 +1,3 @@
-Imports System.Diagnostics
-Imports System.IO
-Imports System.Threading
-Imports System.Windows.Forms
-Imports Xunit
-
 ' Runs in the working folder of run.sh test: port1164 stands for port 0x48C, Com10 and Com11 are
 ' pseudo-terminals whose bytes land in Com10.log and Com11.log, and Com10.cts or Com11.cts holds CTS.
 Public Class DrawerTests
