@@ -64,9 +64,13 @@ Public Class DrawerTests
             File.AppendAllText("port1164", "64" & vbLf)
             Pump()
             Assert.Equal("Closed", Find(form, "StatusDirect").Text)
+            ' Only bit 64 counts, whatever the other bits are.
             File.AppendAllText("port1164", "191" & vbLf)
             Pump()
             Assert.Equal("Open", Find(form, "StatusDirect").Text)
+            File.AppendAllText("port1164", "255" & vbLf)
+            Pump()
+            Assert.Equal("Closed", Find(form, "StatusDirect").Text)
         End Using
     End Sub
 
