@@ -38,18 +38,6 @@ int open(const char *path, int flags, ...)
     return remember(real_open(path, flags, mode), path);
 }
 
-int open64(const char *path, int flags, ...)
-{
-    static int (*real_open64)(const char *, int, ...);
-    va_list ap;
-    va_start(ap, flags);
-    mode_t mode = va_arg(ap, mode_t);
-    va_end(ap);
-    if (!real_open64)
-        real_open64 = dlsym(RTLD_NEXT, "open64");
-    return remember(real_open64(path, flags, mode), path);
-}
-
 int ioctl(int fd, unsigned long request, ...)
 {
     static int (*real_ioctl)(int, unsigned long, ...);
