@@ -2,8 +2,9 @@
 ' pseudo-terminals whose bytes land in Com10.log and Com11.log, and Com10.cts or Com11.cts holds CTS.
 Public Class DrawerTests
 
+    ' Gives up after 20 s, so that a window that never comes fails the test rather than hangs it.
     Private Shared Function Xdotool(ByVal arguments As String) As String
-        Using p As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Using p As Process = Process.Start(New ProcessStartInfo("timeout", "20 xdotool " & arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Dim output As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
             Return output.Trim()
