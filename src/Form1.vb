@@ -75,10 +75,14 @@ Public Class Form1
         StatusDirect.Text = ""
 
         ' Open Printer Serial Port
-        Me.SerialPort10.Open()
-        ' One byte of value 7 is written to kick the drawer.
-        Me.SerialPort10.Write(Chr(7))
-        Me.SerialPort10.Close()
+        Try
+            Me.SerialPort10.Open()
+            ' One byte of value 7 is written to kick the drawer.
+            Me.SerialPort10.Write(Chr(7))
+            Me.SerialPort10.Close()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
 
         Timer2.Start()
 
@@ -92,9 +96,13 @@ Public Class Form1
         StatusDirect.Text = ""
 
         ' Open Printer Serial Port
-        Me.SerialPort11.Open()
-        Me.SerialPort11.Write(Chr(7))
-        Me.SerialPort11.Close()
+        Try
+            Me.SerialPort11.Open()
+            Me.SerialPort11.Write(Chr(7))
+            Me.SerialPort11.Close()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
 
 
         Timer2.Start()
@@ -104,25 +112,33 @@ Public Class Form1
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
         ' See If Its Closed
         If dr1flag Then
-            ' The port is reopened on every 500 ms tick and closed again; Open throws if the COM
-            ' port is absent or held by another process.
-            Me.SerialPort10.Open()
-            ' CTS held high is read as closed.
-            If Me.SerialPort10.CtsHolding Then
-                StatusComm.Text = "Closed"
-            Else
-                StatusComm.Text = "Open"
-            End If
-            Me.SerialPort10.Close()
+            ' The port is reopened on every 500 ms tick and closed again; while Open fails, because
+            ' the COM port is absent or held by another process, the status is unknown and cleared.
+            Try
+                Me.SerialPort10.Open()
+                ' CTS held high is read as closed.
+                If Me.SerialPort10.CtsHolding Then
+                    StatusComm.Text = "Closed"
+                Else
+                    StatusComm.Text = "Open"
+                End If
+                Me.SerialPort10.Close()
+            Catch ex As Exception
+                StatusComm.Text = ""
+            End Try
         End If
         If dr2flag Then
-            Me.SerialPort11.Open()
-            If Me.SerialPort11.CtsHolding Then
-                StatusComm.Text = "Closed"
-            Else
-                StatusComm.Text = "Open"
-            End If
-            Me.SerialPort11.Close()
+            Try
+                Me.SerialPort11.Open()
+                If Me.SerialPort11.CtsHolding Then
+                    StatusComm.Text = "Closed"
+                Else
+                    StatusComm.Text = "Open"
+                End If
+                Me.SerialPort11.Close()
+            Catch ex As Exception
+                StatusComm.Text = ""
+            End Try
         End If
 
     End Sub

@@ -106,6 +106,16 @@ Public Class DrawerTests
             File.WriteAllText("Com10.cts", "")
             Pump()
             Assert.Equal("Closed", Find(form, "StatusComm").Text)
+            ' While COM10 is absent the status is cleared, and it comes back with the port.
+            File.Move("Com10", "Com10.away")
+            Try
+                Pump()
+                Assert.Equal("", Find(form, "StatusComm").Text)
+            Finally
+                File.Move("Com10.away", "Com10")
+            End Try
+            Pump()
+            Assert.Equal("Closed", Find(form, "StatusComm").Text)
         End Using
         File.Delete("Com10.cts")
     End Sub
@@ -117,6 +127,16 @@ Public Class DrawerTests
         File.Delete("Com11.cts")
         File.WriteAllText("Com10.cts", "")
         Using form As Form1 = ShowForm()
+            ' With COM11 absent a click tells why in a message box, and the program goes on.
+            File.Move("Com11", "Com11.away")
+            Try
+                Dim dismiss As New Thread(Sub() Xdotool("search --sync --onlyvisible --name ""^OK$"" mousemove --window %1 10 10 click 1"))
+                dismiss.Start()
+                Click(form, "OpenCom11")
+                dismiss.Join()
+            Finally
+                File.Move("Com11.away", "Com11")
+            End Try
             Click(form, "Open1Direct")
             Assert.Equal(Chr(7), ClickAndReadLog(form, "OpenCom11", "Com11"))
             Pump()
