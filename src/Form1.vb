@@ -43,13 +43,13 @@ Public Class Form1
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
-        Dim KK As Integer
+        Dim sensorBit As Integer
 
         ' Only bit 6 (mask 64) of the port is the drawer sensor: set means closed, clear means
         ' open.
-        KK = Inp(1164) And 64
+        sensorBit = Inp(1164) And 64
 
-        If KK = 64 Then
+        If sensorBit = 64 Then
             StatusDirect.Text = "Closed"
         Else
             StatusDirect.Text = "Open"
