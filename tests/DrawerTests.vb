@@ -11,7 +11,7 @@ Public Class DrawerTests
         End Using
     End Function
 
-    ' Job 1 and job 8: the program starts with its window, and Exit ends it.
+    ' The program starts with its window, and Exit ends it.
     <Fact>
     Public Sub StartShowsTheWindowAndExitEndsTheProgram()
         Dim exe As String = GetType(Form1).Assembly.Location
@@ -53,7 +53,7 @@ Public Class DrawerTests
         Return File.ReadAllLines("port1164")
     End Function
 
-    ' Job 2 and job 4: drawer 1 gets 4 then 0 on port 1164, and the status follows bit 64.
+    ' Drawer 1 gets 4 then 0 on port 1164, and the status follows bit 64.
     <Fact>
     Public Sub OpenDrawer1DirectPulsesThePortAndStatusFollowsBit64()
         File.Delete("port1164")
@@ -75,7 +75,7 @@ Public Class DrawerTests
         End Using
     End Sub
 
-    ' Job 3: drawer 2 gets 8 then 0, and the serial status is cleared and stays so.
+    ' Drawer 2 gets 8 then 0, and the serial status is cleared and stays so.
     <Fact>
     Public Sub OpenDrawer2DirectPulsesThePortAndStopsTheSerialStatus()
         File.Delete("port1164")
@@ -95,7 +95,7 @@ Public Class DrawerTests
         Return File.ReadAllText(port & ".log").Substring(CInt(before))
     End Function
 
-    ' Job 5 and job 7: drawer 1 gets the byte 7 on COM10, and the status follows its CTS.
+    ' Drawer 1 gets the byte 7 on COM10, and the status follows its CTS.
     <Fact>
     Public Sub OpenCom10WritesByte7AndStatusFollowsCts()
         File.Delete("Com10.cts")
@@ -120,7 +120,7 @@ Public Class DrawerTests
         File.Delete("Com10.cts")
     End Sub
 
-    ' Job 6: drawer 2 gets the byte 7 on COM11, the direct status is cleared and stays so, and the
+    ' Drawer 2 gets the byte 7 on COM11, the direct status is cleared and stays so, and the
     ' serial status follows COM11, not COM10.
     <Fact>
     Public Sub OpenCom11WritesByte7AndStatusFollowsCom11()
